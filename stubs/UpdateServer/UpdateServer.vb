@@ -22,6 +22,7 @@ Public Module UpdateServer
         Do
             Dim context As HttpListenerContext = listener.GetContext()
             Dim request As String = context.Request.Url.AbsolutePath.TrimStart("/"c)
+            Dim program As String = Path.Combine(folder, Path.ChangeExtension(request, ".exe"))
             Dim answer As Byte() = Nothing
             If request = "version" Then
                 answer = Encoding.UTF8.GetBytes(FileVersionInfo.GetVersionInfo(Path.Combine(folder, "FootprintFactory.exe")).FileVersion)
@@ -32,11 +33,11 @@ Public Module UpdateServer
                 Else
                     answer = Encoding.UTF8.GetBytes("There is no update for " & name & ".")
                 End If
-            ElseIf request.EndsWith(".gz") AndAlso File.Exists(Path.Combine(folder, Path.ChangeExtension(request, ".exe"))) Then
-                Dim program As Byte() = File.ReadAllBytes(Path.Combine(folder, Path.ChangeExtension(request, ".exe")))
+            ElseIf request.EndsWith(".gz") AndAlso File.Exists(program) Then
+                Dim programBytes As Byte() = File.ReadAllBytes(program)
                 Using zipped As New MemoryStream
                     Using zip As New GZipStream(zipped, CompressionMode.Compress)
-                        zip.Write(program, 0, program.Length)
+                        zip.Write(programBytes, 0, programBytes.Length)
                     End Using
                     answer = zipped.ToArray()
                 End Using

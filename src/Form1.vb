@@ -85,7 +85,7 @@ Public Class Form1
 
         ' the line checks to see if something was entered as a url
         If initUpdatesResult <> "" Then
-            If Mid(initUpdatesResult, 1, 7) = "http://" Then
+            If Mid(initUpdatesResult, 1, 7) = "http://" Or Mid(initUpdatesResult, 1, 8) = "https://" Then
                 mainUpdaterBW.ReportProgress(10)
 
                 ' download the update file
@@ -127,7 +127,7 @@ Public Class Form1
                                     File.Move(backupFpFAppPath, currentFpFAppPath)
 
                                     ' delete new app and restore the old one
-                                    mainUpdaterBW.ReportProgress(35, Err().Description)
+                                    mainUpdaterBW.ReportProgress(35, "Error - the extracted file is not Footprint Factory!  Please try again or contact support for further assistance.")
                                 End If
                             Else
                                 ' delete local update zip file and restore the old ones
@@ -212,7 +212,7 @@ Public Class Form1
 
         ' the line checks to see if something was entered as a url
         If initUpdatesResult <> "" Then
-            If Mid(initUpdatesResult, 1, 7) = "http://" Then
+            If Mid(initUpdatesResult, 1, 7) = "http://" Or Mid(initUpdatesResult, 1, 8) = "https://" Then
                 updaterUpdaterBW.ReportProgress(10)
 
                 ' download the update file
@@ -242,7 +242,7 @@ Public Class Form1
                                     File.Copy(backupUpdaterAppPath, currentUpdaterAppPath)
 
                                     ' delete new app and restore the old one
-                                    updaterUpdaterBW.ReportProgress(35, Err().Description)
+                                    updaterUpdaterBW.ReportProgress(35, "Error - the extracted file is not the Footprint Factory Updater!  Please try again or contact support for further assistance.")
                                 End If
                             Else
                                 ' delete local update zip file and restore the old ones

@@ -2,6 +2,7 @@ Imports System.IO
 Imports System.IO.Compression
 Imports System.Net
 Imports System.Net.Sockets
+Imports System.Text
 Imports System.Threading
 Imports Xunit
 
@@ -73,8 +74,8 @@ Public Class UpdaterTests
         Assert.Equal(program, File.ReadAllBytes(Path.Combine(work, "FootprintFactory.exe")))
     End Sub
 
-    '' Lays out a user's install folder: the built updater, pointed at the server, and the main program at 1.0.0.0
-    Private Function Install() As String
+    '' Lays out a user's install folder: the built updater, pointed at the server (or at serverURL), and the main program at 1.0.0.0
+    Private Function Install(Optional ByVal serverURL As String = Nothing) As String
         Dim folder As String = Path.Combine(work, "install")
         Directory.CreateDirectory(folder)
         For Each builtFile As String In Directory.GetFiles(Path.Combine(builds, "updater"))
@@ -83,13 +84,24 @@ Public Class UpdaterTests
         File.Copy(Path.Combine(builds, "main-1.0.0.0", "FootprintFactory.exe"), Path.Combine(folder, "FootprintFactory.exe"))
         File.Copy(Path.Combine(folder, "FPFUpdater.exe"), Path.Combine(server, "FPFUpdater.exe"))
         Dim config As XDocument = XDocument.Load(Path.Combine(folder, "FPFUpdater.exe.config"))
-        config...<add>.Single(Function(setting) setting.@key = "UpdateServerURL").@value = StartServer()
+        config...<add>.Single(Function(setting) setting.@key = "UpdateServerURL").@value = If(serverURL, StartServer())
         config.Save(Path.Combine(folder, "FPFUpdater.exe.config"))
         Return folder
     End Function
 
-    '' Runs the built updater under Mono and returns what it, and the programs that it starts, print
-    Private Function RunUpdater(ByVal updaterPath As String, ByVal arguments As String) As String
+    '' As the main program does: FPFUpdater.exe (beside the files it needs) into backup/; returns its new path
+    Private Function MoveUpdaterIntoBackup(ByVal folder As String) As String
+        Dim backup As String = Path.Combine(folder, "backup")
+        Directory.CreateDirectory(backup)
+        For Each updaterFile As String In Directory.GetFiles(folder, "*.dll").Concat(Directory.GetFiles(folder, "*.config"))
+            File.Copy(updaterFile, Path.Combine(backup, Path.GetFileName(updaterFile)))
+        Next
+        File.Move(Path.Combine(folder, "FPFUpdater.exe"), Path.Combine(backup, "FPFUpdater.exe"))
+        Return Path.Combine(backup, "FPFUpdater.exe")
+    End Function
+
+    '' Runs the built updater under Mono until it ends (or until waitFor is done) and returns what it, and the programs that it starts, print
+    Private Function RunUpdater(ByVal updaterPath As String, ByVal arguments As String, Optional ByVal waitFor As Task = Nothing) As String
         Dim startInfo As New ProcessStartInfo("mono", """" & updaterPath & """ " & arguments)
         startInfo.UseShellExecute = False
         startInfo.RedirectStandardOutput = True
@@ -97,7 +109,7 @@ Public Class UpdaterTests
         startInfo.EnvironmentVariables("MONO_IOMAP") = "all"
         Using updater As Process = Process.Start(startInfo)
             Dim output As Task(Of String) = updater.StandardOutput.ReadToEndAsync()
-            Dim finished As Boolean = output.Wait(TimeSpan.FromMinutes(2))
+            Dim finished As Boolean = If(waitFor, output).Wait(TimeSpan.FromMinutes(2))
             If Not updater.HasExited Then updater.Kill()
             Assert.True(finished, "the updater did not finish in time")
             Return output.Result
@@ -116,19 +128,36 @@ Public Class UpdaterTests
     <Fact>
     Public Sub Job2_UpdatesTheUpdaterThenTheMainProgram()
         Dim folder As String = Install()
-        ' as the main program does: FPFUpdater.exe (beside the files it needs) into backup/, then backup/FPFUpdater.exe -u
-        Dim backup As String = Path.Combine(folder, "backup")
-        Directory.CreateDirectory(backup)
-        For Each updaterFile As String In Directory.GetFiles(folder, "*.dll").Concat(Directory.GetFiles(folder, "*.config"))
-            File.Copy(updaterFile, Path.Combine(backup, Path.GetFileName(updaterFile)))
-        Next
-        File.Move(Path.Combine(folder, "FPFUpdater.exe"), Path.Combine(backup, "FPFUpdater.exe"))
-
-        Dim output As String = RunUpdater(Path.Combine(backup, "FPFUpdater.exe"), "-u")
+        Dim output As String = RunUpdater(MoveUpdaterIntoBackup(folder), "-u")
         Assert.Equal("Footprint Factory Updater", FileVersionInfo.GetVersionInfo(Path.Combine(folder, "FPFUpdater.exe")).FileDescription)
         Assert.False(File.Exists(Path.Combine(folder, "FPFUpdater.gz")))
         Assert.Contains("Footprint Factory 1.1.0.0", output)
         Assert.Equal("1.1.0.0", FileVersionInfo.GetVersionInfo(Path.Combine(folder, "FootprintFactory.exe")).FileVersion)
+    End Sub
+
+    <Theory>
+    <InlineData("")>
+    <InlineData("-u")>
+    Public Sub BothJobs_FetchTheUpdateFileFromAnHttpsAddress(ByVal arguments As String)
+        Dim https As New TcpListener(IPAddress.Loopback, 0)
+        https.Start()
+        ' a server that names an https address for the update file, where only the port above listens
+        listener.Prefixes.Add("http://localhost:" & FreePort() & "/")
+        listener.Start()
+        Task.Run(Sub()
+                     Do
+                         Dim context As HttpListenerContext = listener.GetContext()
+                         Dim answer As Byte() = Encoding.UTF8.GetBytes(If(context.Request.Url.AbsolutePath = "/version", "1.1.0.0",
+                             "https://localhost:" & CType(https.LocalEndpoint, IPEndPoint).Port & "/update.gz"))
+                         context.Response.OutputStream.Write(answer, 0, answer.Length)
+                         context.Response.Close()
+                     Loop
+                 End Sub)
+        Dim folder As String = Install(listener.Prefixes.First())
+        Dim updater As String = If(arguments = "-u", MoveUpdaterIntoBackup(folder), Path.Combine(folder, "FPFUpdater.exe"))
+        ' the updater connects there, instead of showing the address as a failure
+        RunUpdater(updater, arguments, https.AcceptTcpClientAsync())
+        https.Stop()
     End Sub
 
 End Class

@@ -2,7 +2,6 @@ Imports System.IO
 Imports System.IO.Compression
 Imports System.Net
 Imports System.Net.Sockets
-Imports System.Text
 Imports System.Threading
 Imports Xunit
 
@@ -31,13 +30,13 @@ Public Class UpdaterTests
         probe.Stop()
     End Function
 
-    '' Starts the replacement update server on a free loopback port and returns its address
-    Private Function StartServer() As String
+    '' Starts the replacement update server on a free loopback port (naming update files under downloads, when given) and returns its address
+    Private Function StartServer(Optional ByVal downloads As String = Nothing) As String
         listener.Prefixes.Add("http://localhost:" & FreePort() & "/")
         listener.Start()
         Dim serving As New Thread(Sub()
                                       Try
-                                          UpdateServer.Serve(listener, server)
+                                          UpdateServer.Serve(listener, server, downloads)
                                       Catch ex As Exception
                                       End Try
                                   End Sub)
@@ -74,8 +73,8 @@ Public Class UpdaterTests
         Assert.Equal(program, File.ReadAllBytes(Path.Combine(work, "FootprintFactory.exe")))
     End Sub
 
-    '' Lays out a user's install folder: the built updater, pointed at the server (or at serverURL), and the main program at 1.0.0.0
-    Private Function Install(Optional ByVal serverURL As String = Nothing) As String
+    '' Lays out a user's install folder: the built updater, pointed at the server (see StartServer), and the main program at 1.0.0.0
+    Private Function Install(Optional ByVal downloads As String = Nothing) As String
         Dim folder As String = Path.Combine(work, "install")
         Directory.CreateDirectory(folder)
         For Each builtFile As String In Directory.GetFiles(Path.Combine(builds, "updater"))
@@ -84,7 +83,7 @@ Public Class UpdaterTests
         File.Copy(Path.Combine(builds, "main-1.0.0.0", "FootprintFactory.exe"), Path.Combine(folder, "FootprintFactory.exe"))
         File.Copy(Path.Combine(folder, "FPFUpdater.exe"), Path.Combine(server, "FPFUpdater.exe"))
         Dim config As XDocument = XDocument.Load(Path.Combine(folder, "FPFUpdater.exe.config"))
-        config...<add>.Single(Function(setting) setting.@key = "UpdateServerURL").@value = If(serverURL, StartServer())
+        config...<add>.Single(Function(setting) setting.@key = "UpdateServerURL").@value = StartServer(downloads)
         config.Save(Path.Combine(folder, "FPFUpdater.exe.config"))
         Return folder
     End Function
@@ -141,19 +140,8 @@ Public Class UpdaterTests
     Public Sub BothJobs_FetchTheUpdateFileFromAnHttpsAddress(ByVal arguments As String)
         Dim https As New TcpListener(IPAddress.Loopback, 0)
         https.Start()
-        ' a server that names an https address for the update file, where only the port above listens
-        listener.Prefixes.Add("http://localhost:" & FreePort() & "/")
-        listener.Start()
-        Task.Run(Sub()
-                     Do
-                         Dim context As HttpListenerContext = listener.GetContext()
-                         Dim answer As Byte() = Encoding.UTF8.GetBytes(If(context.Request.Url.AbsolutePath = "/version", "1.1.0.0",
-                             "https://localhost:" & CType(https.LocalEndpoint, IPEndPoint).Port & "/update.gz"))
-                         context.Response.OutputStream.Write(answer, 0, answer.Length)
-                         context.Response.Close()
-                     Loop
-                 End Sub)
-        Dim folder As String = Install(listener.Prefixes.First())
+        ' the server names an https address for the update file, where only this port listens
+        Dim folder As String = Install("https://localhost:" & CType(https.LocalEndpoint, IPEndPoint).Port & "/")
         Dim updater As String = If(arguments = "-u", MoveUpdaterIntoBackup(folder), Path.Combine(folder, "FPFUpdater.exe"))
         ' the updater connects there, instead of showing the address as a failure
         RunUpdater(updater, arguments, https.AcceptTcpClientAsync())

@@ -1,7 +1,7 @@
 ' Replacement for the update server that FPFUpdater asks (the real one can't be had here).
 ' UpdateServer.exe PORT FOLDER serves, on localhost, the released programs that FOLDER holds:
 '   version            the FileVersion of FOLDER's FootprintFactory.exe
-'   url?file=NAME      the address of NAME.gz on this server when FOLDER holds NAME.exe, else a message
+'   url?file=NAME      the address of NAME.gz on this server (or under Serve's downloads address) when FOLDER holds NAME.exe, else a message
 '   NAME.gz            NAME.exe gzipped
 Imports System.IO
 Imports System.IO.Compression
@@ -17,8 +17,8 @@ Public Module UpdateServer
         Serve(listener, args(1))
     End Sub
 
-    '' Answers the listener's requests until it is stopped
-    Public Sub Serve(ByVal listener As HttpListener, ByVal folder As String)
+    '' Answers the listener's requests until it is stopped; downloads, when given, is the address that update files are named under
+    Public Sub Serve(ByVal listener As HttpListener, ByVal folder As String, Optional ByVal downloads As String = Nothing)
         Do
             Dim context As HttpListenerContext = listener.GetContext()
             Dim request As String = context.Request.Url.AbsolutePath.TrimStart("/"c)
@@ -29,7 +29,7 @@ Public Module UpdateServer
             ElseIf request = "url" Then
                 Dim name As String = context.Request.QueryString("file")
                 If File.Exists(Path.Combine(folder, name & ".exe")) Then
-                    answer = Encoding.UTF8.GetBytes(listener.Prefixes.First() & name & ".gz")
+                    answer = Encoding.UTF8.GetBytes(If(downloads, listener.Prefixes.First()) & name & ".gz")
                 Else
                     answer = Encoding.UTF8.GetBytes("There is no update for " & name & ".")
                 End If

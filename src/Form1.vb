@@ -56,9 +56,9 @@ Public Class Form1
         ' Select the picturebox based on if we are updating either the program or updater
         fpfIconPictureBox.Visible = True
 
-        Dim currentUpdaterAppPath As String = Application.StartupPath & "\FootprintFactory.exe"
-        If File.Exists(currentUpdaterAppPath) Then
-            Dim currentFpFVersion As FileVersionInfo = FileVersionInfo.GetVersionInfo(currentUpdaterAppPath)
+        Dim currentFpFAppPath As String = Application.StartupPath & "\FootprintFactory.exe"
+        If File.Exists(currentFpFAppPath) Then
+            Dim currentFpFVersion As FileVersionInfo = FileVersionInfo.GetVersionInfo(currentFpFAppPath)
             Dim currentFpFInternet As String = CheckForInternetUpdateVersion()
 
             If currentFpFInternet = "" Or currentFpFVersion.FileVersion = currentFpFInternet Then

@@ -197,7 +197,7 @@ Public Class Form1
         End Select
     End Sub
     '' Updates the updater executable
-    Private Sub backgroundWorker_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles updaterUpdaterBW.DoWork
+    Private Sub updaterUpdaterBW_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles updaterUpdaterBW.DoWork
 
         Dim initUpdatesResult As String = CheckForInternetUpdateURL(True)
 

@@ -7,8 +7,8 @@ Public Class Form1
         '' Position the form on screen
         Me.StartPosition = FormStartPosition.Manual
 
-        Dim screenWidth As Int32 = CInt(Screen.PrimaryScreen.Bounds.Width)
-        Dim screenHeight As Int32 = CInt(Screen.PrimaryScreen.Bounds.Height)
+        Dim screenWidth As Int32 = Screen.PrimaryScreen.Bounds.Width
+        Dim screenHeight As Int32 = Screen.PrimaryScreen.Bounds.Height
         Dim formWidth As Int32 = Me.Width
         Dim formHeight As Int32 = Me.Height
 
